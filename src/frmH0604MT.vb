@@ -69,12 +69,15 @@ Public Class frmH0604MT
 
     Private Sub frmH0604MT_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim strRtn As String = ""
+        ' Mono raises Shown even when Load has closed the window.
+        If Me.IsDisposed Then Exit Sub
         ' Paints the waiting message set in Load before the blocking database setup below.
         Me.Refresh()
         strRtn = fncInitDB()
         If strRtn <> "" Then
             MessageBox.Show(strRtn, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Me.Close()
+            Exit Sub
         End If
         Me.lblStatus.Text = "抽出条件を確認して、まず ＰＬＵファイルを作成して下さい"
         ' gintLengthOfset fixes the PLU layout, and so which extra field these labels name.
@@ -515,6 +518,8 @@ Public Class frmH0604MT
                         ' includes departments. A stopped run leaves the partial Uri.PLU in place
                         ' and skips only the per-store copies.
                         Using sw As New StreamWriter(strPLUFile, True, Encoding.Default)
+                            ' CRLF ends each record, as on Windows, also where the newline is LF.
+                            sw.NewLine = vbCrLf
                             For Each drBumon As DataRow In gdtbBumon.Rows
                                 ' This is called for every department even at offset -2, where
                                 ' nothing is written, because it also raises mintTax to the
