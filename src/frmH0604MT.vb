@@ -846,12 +846,13 @@ Public Class frmH0604MT
                 If intTaxNo = 0 Then
                     For Each drBumon As DataRow In gdtbBumon.Rows
                         If CInt(.Rows(intRow)("BUMON")) = CInt(drBumon("CD")) Then
-                            intTax = CInt(.Rows(intRow)("BUMON"))
+                            intTaxNo = CInt(drBumon("TAXNO"))
                             Exit For
                         End If
                     Next
                 End If
-                ' A product tax number of 0 falls back to code 1, as for departments.
+                ' A product tax number of 0 takes its department's; 0 there too falls back to code 1,
+                ' as for departments.
                 If intTaxNo = 0 Then
                     intTaxNo = 1
                 End If

@@ -154,6 +154,20 @@ Public Module Harness
         Return frm
     End Function
 
+    ''' <summary>Line by line, so that a failure shows the line that differs.</summary>
+    Public Sub AssertLines(ByVal expected() As String, ByVal actual() As String)
+        For i = 0 To Math.Min(expected.Length, actual.Length) - 1
+            Assert.Equal(expected(i), actual(i))
+        Next
+        Assert.Equal(expected.Length, actual.Length)
+    End Sub
+
+    ''' <summary>The field at Shift_JIS byte intStart of a record, to its end or intLen bytes.</summary>
+    Public Function Field(ByVal strLine As String, ByVal intStart As Integer, Optional ByVal intLen As Integer = -1) As String
+        Dim bytLine = Encoding.GetEncoding("Shift_JIS").GetBytes(strLine)
+        Return Encoding.GetEncoding("Shift_JIS").GetString(bytLine, intStart, If(intLen < 0, bytLine.Length - intStart, intLen))
+    End Function
+
     ''' <summary>Shift_JIS lines of a file (CRLF ends each).</summary>
     Public Function SjisLines(ByVal strFile As String) As String()
         Return File.ReadAllText(strFile, Encoding.GetEncoding("Shift_JIS")).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
