@@ -8,7 +8,7 @@ work=${H0604MT_WORK:-/tmp/h0604mt}
 export H0604MT_PGPORT=${H0604MT_PGPORT:-55432}
 pgbin=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -n 1)
 as_postgres() { if [ "$(id -u)" = 0 ]; then runuser -u postgres -- "$@"; else "$@"; fi; }
-cleanup() { kill $(jobs -p) 2>/dev/null; pkill -f "link=$here/src/bin" 2>/dev/null; true; }
+cleanup() { kill $(jobs -p) 2>/dev/null; pkill -f "link=$here/src/bin" 2>/dev/null; pkill -f "do rb --ymodem"; true; }
 trap cleanup EXIT
 mkdir -p "$work"
 
@@ -60,7 +60,7 @@ bin=$here/src/bin/Debug/net48
 mkdir -p "$here/received"
 ( cd "$here/received"
   while :; do
-    socat pty,raw,echo=0,link="$bin/COM1" SYSTEM:"while true; do rb --ymodem -y; done",pty,raw,echo=0 2>/dev/null
+    socat pty,raw,echo=0,wait-slave,link="$bin/COM1" SYSTEM:"while true; do rb --ymodem -y; sleep 1; done",pty,raw,echo=0 2>/dev/null
     sleep 0.2
   done ) &
 cd "$bin"

@@ -114,6 +114,8 @@ Public Module Harness
         For Each frm In Application.OpenForms.Cast(Of Form)().ToList()
             If Not frm.Modal OrElse Not frm.Visible OrElse frm.Tag IsNot Nothing Then Continue For
             frm.Tag = "answered"
+            ' a dialog such as the file dialog's form is shown again later
+            AddHandler frm.VisibleChanged, Sub() If Not frm.Visible Then frm.Tag = Nothing
             tmr.Stop()
             If frm.GetType().Name = "MessageBoxForm" Then
                 Seen.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)))
