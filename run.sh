@@ -41,12 +41,12 @@ if [ -z "${DISPLAY:-}" ]; then
   sleep 1
 fi
 # (LC_MESSAGES=C: Mono reads the system's error texts as UTF-8)
-run_mono() { LOCPATH=$work/locale LANG=ja_JP.SJIS LC_MESSAGES=C MONO_IOMAP=all LD_PRELOAD=$work/ptyioctl.so mono "$@"; }
+run_mono=(env LOCPATH=$work/locale LANG=ja_JP.SJIS LC_MESSAGES=C MONO_IOMAP=all LD_PRELOAD=$work/ptyioctl.so mono)
 
 if [ "${1:-}" = test ]; then
   cd "$here/tests/H0604MT.Tests/bin/Debug/net48"
   set +e
-  run_mono xunit.console.exe H0604MT.Tests.dll -noappdomain -parallel none | tee "$work/test.log"
+  timeout 1200 "${run_mono[@]}" xunit.console.exe H0604MT.Tests.dll -noappdomain -parallel none | tee "$work/test.log"
   rc=${PIPESTATUS[0]}
   # the plain closing line: N passed, N failed
   sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$work/test.log" |
@@ -55,13 +55,14 @@ if [ "${1:-}" = test ]; then
 fi
 
 # the handheld stand-in: rb --ymodem behind a pty that socat links as COM1 beside the program,
-# one handheld after another while the port is open; what it receives lands in received/
+# started when the program opens the port, one handheld after another while it stays open;
+# what it receives lands in received/
 bin=$here/src/bin/Debug/net48
 mkdir -p "$here/received"
 ( cd "$here/received"
   while :; do
-    socat pty,raw,echo=0,wait-slave,link="$bin/COM1" SYSTEM:"while true; do rb --ymodem -y; sleep 1; done",pty,raw,echo=0 2>/dev/null
+    socat pty,raw,echo=0,wait-slave,link="$bin/COM1" SYSTEM:"while true; do rb --ymodem -y; sleep 1; done" 2>/dev/null
     sleep 0.2
   done ) &
 cd "$bin"
-run_mono H0604MT.exe "$@"
+"${run_mono[@]}" H0604MT.exe "$@"

@@ -28,7 +28,7 @@ Public Class SendTests
 
     ''' <summary>The handheld stand-in of the README: rb --ymodem, one handheld after another.</summary>
     Private Sub Lrzsz()
-        Socat("SYSTEM:\""while true; do rb --ymodem -y 2>/dev/null; sleep 1; done\"",pty,raw,echo=0")
+        Socat("SYSTEM:\""while true; do rb --ymodem -y 2>/dev/null; sleep 1; done\""")
     End Sub
 
     Private Sub StopSocat()
