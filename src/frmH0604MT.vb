@@ -314,6 +314,10 @@ Public Class frmH0604MT
         lbl07.Visible = True
         btn11.Visible = True
         lbl11.Visible = True
+        btn05.Visible = True
+        lbl05.Visible = True
+        btn09.Visible = True
+        lbl09.Visible = True
         btn04.Visible = False
         lbl04.Visible = False
     End Sub

@@ -65,7 +65,7 @@ Public Class KeysTests
                   AnswerSettings("1234", "2", "9600")
                   Press(frm, Keys.F4)
                   Assert.Equal({"COM2", "9600"}, {frm.lblPortNum.Text, frm.lblBaudRate.Text})
-                  Assert.True(frm.btn07.Visible And frm.btn11.Visible And Not frm.btn04.Visible)
+                  Assert.True(frm.btn05.Visible And frm.btn07.Visible And frm.btn09.Visible And frm.btn11.Visible And Not frm.btn04.Visible)
               End Sub)
         ' read again at the next start
         RunUI(Sub()
