@@ -590,11 +590,12 @@ Public Class frmH0604MT
                         End Using
 
                         If Not blnStop Then
-                            ' With store lock 1 and no stock field, the file is the same for every
-                            ' store, so each store gets its own Uri####.PLU copy. Otherwise the
-                            ' file holds this store's data and only the entered store gets a copy:
-                            ' "12" gives Uri0012.PLU.
-                            If gintSyohnTenpoLock = 1 AndAlso gintLengthOfset < 42 Then
+                            ' With store lock 1, no stock field and the stock box off, the file is
+                            ' the same for every store, so each store gets its own Uri####.PLU copy.
+                            ' Otherwise the file holds this store's data (its stock, or its list
+                            ' filtered by its stock) and only the entered store gets a copy: "12"
+                            ' gives Uri0012.PLU.
+                            If gintSyohnTenpoLock = 1 AndAlso gintLengthOfset < 42 AndAlso Not chk在庫.Checked Then
                                 If mdtbTENPO Is Nothing Then
                                     mdtbTENPO = New DataTable
                                     GetMaster(mdtbTENPO, "TENPO", Nothing)

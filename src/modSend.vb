@@ -32,6 +32,9 @@ Module modSend
         Dim i As Integer
         Dim fl As System.IO.FileInfo
 
+        ' A batch that failed part way leaves totals behind, so each batch starts from zero.
+        mint送信残ByteSize = 0
+        mint送信残FileCount = 0
         For i = 0 To strSendFile.Length - 1
             fl = My.Computer.FileSystem.GetFileInfo(strSendFile(i))
             mint送信残ByteSize = CInt(mint送信残ByteSize + fl.Length)
@@ -97,7 +100,7 @@ Module modSend
             If mintFileNum <> 0 Then
                 FileClose(mintFileNum)
             End If
-            Return 0
+            Return EFILEIO
         End Try
 
 
@@ -148,8 +151,9 @@ Module modSend
                 Exit Do
             End If
             intRet = sendblock(blocknum, cnt)
-            ' sendblock sends only the low 8 bits, so block numbers wrap from 255 to 0.
-            blocknum = blocknum + 1
+            ' sendblock sends only the low 8 bits, so block numbers wrap from 255 to 0, and the
+            ' Short counter wraps with them rather than overflow in a file of over 32767 blocks.
+            blocknum = (blocknum + 1) And 255
 
             If intRet <> 0 Then
                 ysendfile = intRet
@@ -242,6 +246,7 @@ SEEKNAK:
     Private Function setfileinfo(ByVal strFileName As String) As Short
         Dim count As Integer
         Dim fl As System.IO.FileInfo
+        Dim bytFileData() As Byte
 
         Dim strFileData As String = ""
 
@@ -265,13 +270,17 @@ SEEKNAK:
         If mint送信残ByteSize < 0 Then mint送信残ByteSize = 0
 
         '/** Set SEND File Name **/
-        For count = 0 To strFileData.Length - 1
-            ' Windows file names cannot contain "?", so only the marker added above becomes the
-            ' zero byte.
-            If strFileData.Substring(count, 1) = "?" Then
+        ' The header goes in Shift_JIS bytes, and the rest of the block is zeros, not what the
+        ' previous file's last data block left in the buffer.
+        bytFileData = System.Text.Encoding.GetEncoding("Shift_JIS").GetBytes(strFileData)
+        Array.Clear(gbytBlockBuffer, 0, 1024)
+        For count = 0 To bytFileData.Length - 1
+            ' Windows file names cannot contain "?", and no Shift_JIS second byte is one, so only
+            ' the marker added above becomes the zero byte.
+            If bytFileData(count) = AscW("?") Then
                 gbytBlockBuffer(count) = 0
             Else
-                gbytBlockBuffer(count) = CByte(Asc(strFileData.Substring(count, 1)))
+                gbytBlockBuffer(count) = bytFileData(count)
             End If
         Next count
 

@@ -442,11 +442,11 @@ Module modSerial
 
     Public Sub DialModem()
 
-        ' Open COM1
-        Using fs = My.Computer.Ports.OpenSerialPort("COM1", 9600)
-            fs.DtrEnable = True
-            fs.Write("ATDT 555-0100" & ControlChars.CrLf)
-        End Using
+        ' Open COM1. The port stays open as gobjSerialPort, since closing it drops DTR and the
+        ' modem hangs up; fncPortClose ends the call.
+        gobjSerialPort = My.Computer.Ports.OpenSerialPort("COM1", 9600)
+        gobjSerialPort.DtrEnable = True
+        gobjSerialPort.Write("ATDT 555-0100" & ControlChars.CrLf)
 
     End Sub
 

@@ -74,6 +74,7 @@ Public Class PluTests
         Reset(13, 1, 0)
         Sample()
         Product(4905555555556, "共通品", 10, 200, 100, 0, intTenpo:=0, intRepot:=7)
+        Sql("insert into BSYOHN values (1, 2, 4905555555556, 5)")
         RunUI(Sub()
                   Dim frm = StartMain()
                   F7(frm)
@@ -82,6 +83,14 @@ Public Class PluTests
                                "4905555555556" & "共通品" & Space(10) & "0010" & "00000200" & "10" & "0000010000" & "00000200" & "0" & "0000"}, Plu())
                   Assert.Equal(Plu(), Plu("Uri0001.PLU"))
                   Assert.Equal(Plu(), Plu("Uri0002.PLU"))
+                  ' the stock box makes the list the typed store's, so only its copy
+                  File.Delete(Path.Combine(HandyDir, "Uri0002.PLU"))
+                  File.Delete(Path.Combine(HandyDir, "Uri0001.PLU"))
+                  frm.txtTenpo.Text = "2"
+                  frm.chk在庫.Checked = True
+                  F7(frm)
+                  Assert.True(File.Exists(Path.Combine(HandyDir, "Uri0002.PLU")))
+                  Assert.False(File.Exists(Path.Combine(HandyDir, "Uri0001.PLU")))
               End Sub)
         ' offset 42: stock of the typed store from BSYOHN, the stock box leaves out no or no positive stock
         Reset(42, 1, 0)

@@ -137,6 +137,17 @@ Public Class SendTests
                   Assert.True(frm.btn09.Enabled And frm.btn05.Enabled)
               End Sub)
         Assert.Equal(File.ReadAllBytes(strTax), File.ReadAllBytes(Path.Combine(mstrReceived, "TAXMF.Dat")))
+        ' a file that another program holds open: the send ends with the open failure
+        Lrzsz()
+        RunUI(Sub()
+                  Dim frm = StartMain()
+                  Using New FileStream(strTax, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                      ChooseFile(frm, strTax, New List(Of String))
+                      Answers.Enqueue(DialogResult.Yes)
+                      frm.btn09.PerformClick()
+                  End Using
+                  Assert.Equal("ファイルのオープン失敗により、転送を中断終了しました", frm.lblStatus.Text)
+              End Sub)
     End Sub
 
     <Fact>
@@ -219,7 +230,7 @@ Public Class SendTests
 
         ''' <summary>Block 0 number i as text, its zero bytes as "|".</summary>
         Public Function Header(ByVal i As Integer) As String
-            Return Encoding.ASCII.GetString(Blocks.Where(Function(blk) blk(1) = 0).ElementAt(i).Skip(3).ToArray()).Replace(ChrW(0), "|")
+            Return Encoding.GetEncoding("Shift_JIS").GetString(Blocks.Where(Function(blk) blk(1) = 0).ElementAt(i).Skip(3).ToArray()).Replace(ChrW(0), "|")
         End Function
     End Class
 
@@ -266,20 +277,21 @@ Public Class SendTests
         Dim fi As New FileInfo(Path.Combine(HandyDir, "Uri.PLU"))
         Assert.StartsWith("Uri.PLU|2700 " & fi.LastWriteTime.ToString() & " 1 2700 ", rx.Header(0))
         Assert.True(rx.Blocks.Last().Skip(3).All(Function(b) b = 0))
-        ' two files in one batch: the header carries the files and bytes still to come
-        File.WriteAllBytes(Path.Combine(HandyDir, "A.Dat"), New Byte(299) {})
+        ' two files in one batch: the header carries the files and bytes still to come, a Japanese
+        ' name in Shift_JIS, and zeros after it, also behind the first file's padded last block
+        File.WriteAllBytes(Path.Combine(HandyDir, "税A.Dat"), New Byte(299) {})
         File.WriteAllBytes(Path.Combine(HandyDir, "B.Dat"), New Byte(199) {})
         Dim rx2 As New Receiver(Me)
         Dim intRtn As Short = -1
         RunUI(Sub()
                   Assert.Null(fncPortOpen("COM1", 115200))
-                  intRtn = fncYSend({Path.Combine(HandyDir, "A.Dat"), Path.Combine(HandyDir, "B.Dat")})
+                  intRtn = fncYSend({Path.Combine(HandyDir, "税A.Dat"), Path.Combine(HandyDir, "B.Dat")})
                   fncPortClose()
               End Sub)
         rx2.Join()
         Assert.Equal(0S, intRtn)
-        Assert.Matches("^A\.Dat\|300 [^|]* 2 500 ", rx2.Header(0))
-        Assert.Matches("^B\.Dat\|200 [^|]* 1 200 ", rx2.Header(1))
+        Assert.Matches("^税A\.Dat\|300 [^|]* 2 500 \|+$", rx2.Header(0))
+        Assert.Matches("^B\.Dat\|200 [^|]* 1 200 \|+$", rx2.Header(1))
     End Sub
 
     <Fact>
