@@ -329,22 +329,19 @@ WAITLOOP:
 
         Dim data As Short
 
-        Dim cnt2 As UShort
         Dim count As Short
 
         Dim r As Short
         Dim chksum As UShort
-        Dim tmpcount As UShort
+        Dim retrycount As UShort
 
-        cnt2 = CUShort(blocklen)
-        tmpcount = 0
+        retrycount = 0
         Do
             '*** MARGE 128バイトブロック指定時のSOH対応 
             SendLine(CShort(IIf(blocklen = 1024, STX, SOH)))
             SendLine(CShort(blocknum And 255))
             ' The second header byte is the ones' complement of the block number. Example: block 1
             ' is sent as 1 and 254.
-            data = CShort((Not blocknum) And 255)
             SendLine(CShort((Not blocknum) And 255))
             chksum = 0
 
@@ -356,7 +353,7 @@ WAITLOOP:
 
             ' Feeding two zero bytes pushes the last data bytes through the table so the final
             ' value covers the whole block.
-            chksum = CUShort(UpdCRC16(0, UpdCRC16(0, chksum)))
+            chksum = UpdCRC16(0, UpdCRC16(0, chksum))
             ' The high byte is sent first.
             SendLine(CShort(chksum >> 8))
             SendLine(CShort(chksum And &HFF))
@@ -368,8 +365,8 @@ WAITLOOP:
                 Exit Function
             End If
 
-            tmpcount = tmpcount + 1
-        Loop Until tmpcount > 9
+            retrycount = retrycount + 1
+        Loop Until retrycount > 9
         sendblock = ERETRYMAX
     End Function
 
