@@ -208,10 +208,10 @@ SEEKINIT:
     End Function
 
     Private Function waitnak(ByVal flag As UShort) As Short
-        Dim cn As Short
+        Dim prevch As Short
         Dim c As Short
 
-        cn = 0
+        prevch = 0
 SEEKNAK:
         '**** timsenc ****
         c = ReadLineX(mintSendTimeout)
@@ -225,15 +225,15 @@ SEEKNAK:
             Case USERABORT
                 Return EUSERABORT
             Case CAN
-                If cn = CAN Then
+                If prevch = CAN Then
                     Return EGOTCANCEL
                 Else
-                    ' cn holds the previous character, so only two CANs in a row cancel.
-                    cn = c
+                    ' Only two CANs in a row cancel.
+                    prevch = c
                     GoTo SEEKNAK
                 End If
             Case Else
-                cn = c
+                prevch = c
                 GoTo SEEKNAK
         End Select
 
@@ -294,10 +294,10 @@ SEEKNAK:
     ''' </summary>
     Private Function wait(ByVal chr As Short) As Short
 
-        Dim tmpcount As Short
+        Dim prevch As Short
         Dim c As Short
 
-        tmpcount = 0
+        prevch = 0
 WAITLOOP:
         ''*** MARGE 最後の1行をAPPLICATION側に返送
         c = ReadLineX(mintSendTimeout)
@@ -310,16 +310,16 @@ WAITLOOP:
                 Return EUSERABORT
             Case CAN
                 'CANが送られてきた時のエラー処理
-                If tmpcount = CAN Then
+                If prevch = CAN Then
                     Return EGOTCANCEL
                 Else
-                    tmpcount = c
+                    prevch = c
                     GoTo WAITLOOP
                 End If
             Case chr
                 Return 0
             Case Else
-                tmpcount = c
+                prevch = c
                 GoTo WAITLOOP
         End Select
 
