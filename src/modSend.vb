@@ -121,8 +121,7 @@ Module modSend
             Exit Function
         End If
         ' A header longer than 128 bytes needs a 1024-byte block 0.
-        intRet = IIf(cnt > 128, 1024, 128)
-        intRet = sendblock(0, intRet)
+        intRet = sendblock(0, IIf(cnt > 128, 1024, 128))
         If intRet <> 0 Then
             ysendfile = intRet
             Exit Function
