@@ -149,12 +149,10 @@ Module modSerial
     ''' </summary>
     Public Function SendLine(ByVal shtCode As Short) As Short
 
-        Dim bytCode As Byte
-        bytCode = CByte(shtCode)
-        Dim bytTmp(1) As Byte
-        bytTmp(0) = bytCode
+        Dim bytSend(1) As Byte
+        bytSend(0) = CByte(shtCode)
         Try
-            gobjSerialPort.Write(bytTmp, 0, 1)
+            gobjSerialPort.Write(bytSend, 0, 1)
 
         Catch ex As Exception
 
@@ -433,11 +431,9 @@ Module modSerial
     ''' </summary>
     Public Function UpdCRC16(ByVal ushCp As UShort, ByVal ushCrc As UShort) As UShort
         Dim ushIdx As UShort
-        Dim ushTmp As UShort
         ushIdx = (ushCrc >> 8) And 255
-        ushTmp = gushCrcTab16(ushIdx)
         ' Shifting a UShort left by 8 drops its high byte, so the result stays 16 bits.
-        Return CUShort(ushTmp Xor (ushCrc << 8) Xor ushCp)
+        Return gushCrcTab16(ushIdx) Xor (ushCrc << 8) Xor ushCp
     End Function
 
     Public Sub DialModem()
