@@ -999,10 +999,10 @@ Public Class frmH0604MT
             My.Forms.frmSending.Show()
             Dim intRtn As Short = fncYSend(strSendFileList)
             My.Forms.frmSending.Close()
-            If 0 <= intRtn And intRtn <= 7 Then
+            If OK <= intRtn And intRtn <= EPROTOCOL Then
                 Me.lblStatus.Text = gstrErrMsg(intRtn)
             End If
-            If intRtn <> 0 Then
+            If intRtn <> OK Then
                 Exit Do
             End If
             Dim strMsg As String = "再度 次のハンディーターミナルへダウンロードを行いますか？"

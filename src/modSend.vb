@@ -42,7 +42,7 @@ Module modSend
         Next
 
         fncYSend = fncSendMain(strSendFile)
-        If fncYSend = 0 Then
+        If fncYSend = OK Then
         Else
             ' Only a user abort sends the CAN pair; every other failure ends without one.
             If fncYSend = EUSERABORT Then
@@ -59,7 +59,7 @@ Module modSend
 
         ' The receiver's first "C" must arrive before any file is opened.
         shtRet = waitinit()
-        If shtRet <> 0 Then
+        If shtRet <> OK Then
             fncSendMain = shtRet
             Exit Function
         End If
@@ -70,7 +70,7 @@ Module modSend
             If mintFileNum <> 0 Then
                 FileClose(mintFileNum)
             End If
-            If shtRet <> 0 Then
+            If shtRet <> OK Then
                 fncSendMain = shtRet
                 Exit Function
             End If
@@ -79,7 +79,7 @@ Module modSend
         '以後の通信のためのダミー送信
         Call subSendNull()
 
-        Return 0
+        Return OK
     End Function
 
     Private Function ysendfile(ByVal strFileName As String) As Short
@@ -108,7 +108,7 @@ Module modSend
         Eofseen = False
         If mintInitiate = 0 Then
             intRet = waitnak(1)
-            If intRet <> 0 Then
+            If intRet <> OK Then
                 ysendfile = intRet
                 Exit Function
             End If
@@ -122,14 +122,14 @@ Module modSend
         End If
         ' A header longer than 128 bytes needs a 1024-byte block 0.
         intRet = sendblock(0, IIf(cnt > 128, 1024, 128))
-        If intRet <> 0 Then
+        If intRet <> OK Then
             ysendfile = intRet
             Exit Function
         End If
 
         ' After block 0 is acknowledged, the receiver must send "C" again before any data block.
         intRet = waitnak(0)
-        If intRet <> 0 Then
+        If intRet <> OK Then
             ysendfile = intRet
             Exit Function
         End If
@@ -154,7 +154,7 @@ Module modSend
             ' Short counter wraps with them rather than overflow in a file of over 32767 blocks.
             blocknum = (blocknum + 1) And 255
 
-            If intRet <> 0 Then
+            If intRet <> OK Then
                 ysendfile = intRet
                 Exit Function
             End If
@@ -197,7 +197,7 @@ SEEKINIT:
                 GoTo SEEKINIT
             Case WANTCRC
                 mintInitiate = 1
-                Return 0
+                Return OK
             Case USERABORT
                 Return EUSERABORT
             Case Else
@@ -218,7 +218,7 @@ SEEKNAK:
         ' NAK is not accepted here; only "C" lets the send go on.
         Select Case c
             Case WANTCRC
-                Return 0
+                Return OK
             Case TIMEOUT
                 Return ETIMEOUT
             Case USERABORT
@@ -316,7 +316,7 @@ WAITLOOP:
                     GoTo WAITLOOP
                 End If
             Case chr
-                Return 0
+                Return OK
             Case Else
                 prevch = c
                 GoTo WAITLOOP
