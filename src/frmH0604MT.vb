@@ -153,7 +153,6 @@ Public Class frmH0604MT
         Dim stmReader As System.IO.StreamReader
         Dim serializer As System.Xml.Serialization.XmlSerializer
         Dim strFileName As String
-        Dim e As Exception
 
         encording = System.Text.Encoding.GetEncoding("Shift_JIS")
         'XmlSerializerオブジェクトを作成
@@ -176,7 +175,7 @@ Public Class frmH0604MT
             Me.gudtMyIni = CType(serializer.Deserialize(stmReader), HandyIni)
             'ファイルを閉じる
             stmReader.Close()
-        Catch e
+        Catch
             'ファイルを閉じる
             stmReader.Close()
             MessageBox.Show("設定ファイル Handy_B.xmlの内容が不正です。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -781,8 +780,7 @@ Public Class frmH0604MT
     Private Function GetTax(ByVal intCD As Integer) As Integer
         Dim decTax As Decimal = -1
         Dim intToday As Integer
-        Dim dtToday As Date = Today
-        intToday = CInt(dtToday.ToString("yyyyMMdd"))
+        intToday = CInt(Today.ToString("yyyyMMdd"))
         With gobjTAXMF.mudtTAXMF(0)
             .mintKAISYA = gintIni会社
             .mintCD = intCD
@@ -805,7 +803,6 @@ Public Class frmH0604MT
         Dim decBaika As Decimal
         Dim decBaika2 As Decimal
         Dim intByte As Integer
-        Dim intSirTax As Integer
         Dim intTax As Integer
         Dim intRepo As Integer
         Dim intUriTax As Integer
@@ -816,7 +813,6 @@ Public Class frmH0604MT
         Dim strFmt7 As String
         Dim strFmt8 As String = New String("0"c, 8)
         strLine = ""
-        intSirTax = 0
         intTax = 0
         Dim strFmt9 As String = New String("0"c, 9)
         strFmt7 = New String("0"c, 7)
@@ -824,7 +820,6 @@ Public Class frmH0604MT
         decZaiko = 0
 
         With gobjSYOHN.mDBTable
-            intSirTax = CInt(.Rows(intRow)("SIRTAX"))
             intUriTax = CInt(.Rows(intRow)("URITAX"))
             decGenka = CDec(.Rows(intRow)("DKIN"))
             ' Cost is stored in hundredths and Int floors, so 98.765 gives 9876 and -1.005 gives
