@@ -127,13 +127,13 @@ Module modSerial
     ''' and the deadline is fixed once from the clock.
     ''' </summary>
     Public Function ReadLineX(ByVal intTimeOut As Integer) As Short
-        Dim datNow As Date = Now.AddMilliseconds(intTimeOut)
+        Dim datDeadline As Date = Now.AddMilliseconds(intTimeOut)
 
         Do While gobjSerialPort.BytesToRead <= 0
             If gblnFlgCancel = True Then
                 Return USERABORT
             End If
-            If Now >= datNow Then
+            If Now >= datDeadline Then
                 Return TIMEOUT
             End If
             Application.DoEvents()
